@@ -109,7 +109,7 @@ Module MyMidi
         bufsize = 512
         Hwnd = 0
         ' The quotes keep a path with spaces as one MCI argument.
-        full_name = Chr$(34) & MF & Chr$(34)
+        full_name = Chr(34) & MF & Chr(34)
         'Midiを停止する
         Stopmidi()
 
@@ -141,7 +141,7 @@ Module MyMidi
         Hwnd = 0
         ' MF is taken relative to CurDir(). The old device is closed first so the alias Midi is
         ' free for the open.
-        full_name = Chr$(34) & CurDir() & "\" & MF & Chr$(34)
+        full_name = Chr(34) & CurDir() & "\" & MF & Chr(34)
         'Midiを停止する
         Stopmidi()
 
