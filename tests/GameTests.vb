@@ -38,6 +38,14 @@ Public Class GameTests
         GetType(Control).GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, {e})
     End Sub
 
+    ' Makes the numbers the tower and sets the falling box just above it, to land in two ticks.
+    Private Shared Sub LandOnTower(ByVal falling As Integer, ByVal ParamArray tower() As Short)
+        TsunBox = tower.Length
+        tower.CopyTo(StackNumber, 1)
+        BoxNum = falling
+        BoxY = 300
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Stopmidi()
         My.Forms.Form1 = Nothing
@@ -165,7 +173,7 @@ Public Class GameTests
                      If Phase <> 1 Then Return False
                      start = game.picKagura.Top
                      number = BoxNum
-                     BoxY = 300
+                     LandOnTower(number)
                      Return False
                  End If
                  landed = landed Or Phase = 3
@@ -186,11 +194,7 @@ Public Class GameTests
                  Dim game = My.Forms.Form1
                  If Not arranged Then
                      If Phase <> 1 Then Return False
-                     TsunBox = 2
-                     StackNumber(1) = 3
-                     StackNumber(2) = -5
-                     BoxNum = 2
-                     BoxY = 300
+                     LandOnTower(2, 3, -5)
                      arranged = True
                      AddHandler game.BoxDropTimer.Tick, Sub() happy = happy Or (Phase = 7 AndAlso game.picKagura.Image Is game.Kagura5.Image)
                      Return False
@@ -199,7 +203,6 @@ Public Class GameTests
                  If Not happy OrElse Phase <> 1 Then Return False
                  Assert.Equal("+100Points", shown)
                  Assert.Equal(100L, KaguraPoint)
-                 Assert.True(happy)
                  Assert.Same(game.Kagura4.Image, game.picKagura.Image)
                  Assert.True(game.lblSerif.Visible)
                  Assert.StartsWith("べ…べつに", game.lblSerif.Text)
@@ -268,12 +271,7 @@ Public Class GameTests
                  Dim game = My.Forms.Form1
                  If Not arranged Then
                      If Phase <> 1 Then Return False
-                     TsunBox = 5
-                     For i = 1 To 5
-                         StackNumber(i) = 1
-                     Next
-                     BoxNum = 1
-                     BoxY = 300
+                     LandOnTower(1, 1, 1, 1, 1, 1)
                      KaguraPoint = score
                      arranged = True
                  ElseIf closing Is Nothing AndAlso game.lblSerif.Visible Then
