@@ -82,6 +82,7 @@ Module TsunToreCode
     Sub BoxesMake()
         Dim Count As Integer
         For Count = 0 To 19
+            If Boxes(Count) IsNot Nothing Then Boxes(Count).Dispose()
             Boxes(Count) = New Label
             Form1.Controls.Add(Boxes(Count))
             Boxes(Count).Width = Form1.Label1.Width

@@ -266,7 +266,7 @@ Public Class GameTests
     <InlineData(0L, "もっと…", "Kagura0")>
     <InlineData(1001L, "が…がんばったじゃない。", "Kagura4")>
     Public Sub NonZeroTowerOfSixEndsTheGameAndTheTitleComesBack(ByVal score As Long, ByVal line As String, ByVal pose As String)
-        Dim arranged As Boolean, said As String = Nothing, closing As Stopwatch = Nothing
+        Dim arranged, back As Boolean, said As String = Nothing, closing As Stopwatch = Nothing, controls As Integer
         Play(Function()
                  Dim game = My.Forms.Form1
                  If Not arranged Then
@@ -274,6 +274,11 @@ Public Class GameTests
                      LandOnTower(1, 1, 1, 1, 1, 1)
                      KaguraPoint = score
                      arranged = True
+                     controls = game.Controls.Count
+                 ElseIf back Then
+                     ' The next game's boxes take the place of this game's.
+                     Assert.Equal(controls, game.Controls.Count)
+                     Return True
                  ElseIf closing Is Nothing AndAlso game.lblSerif.Visible Then
                      said = game.lblSerif.Text
                      Assert.Equal(9S, Phase)
@@ -288,7 +293,8 @@ Public Class GameTests
                  Assert.Equal("topen.mid", MidiName)
                  Assert.StartsWith(line, said)
                  Assert.InRange(closing.ElapsedMilliseconds, 3500, 8000)
-                 Return True
+                 back = True
+                 Return False
              End Function)
     End Sub
 
