@@ -22,17 +22,17 @@ Module MyMidi
         'Midiの現在の再生位置を返す
 
         Dim MidiPosition As Integer
-        Dim mcicmd As Integer
+        Dim bufsize As Integer
         Dim lngRetValue As Integer
         Dim Hwnd As Integer
         Dim returnedString As String
         returnedString = Space(256)
-        mcicmd = 512
+        bufsize = 512
         Hwnd = 0
         lngRetValue = mciSendString("Status Midi position", _
-            returnedString, mcicmd, Hwnd)
+            returnedString, bufsize, Hwnd)
         ' Val reads the leading digits of the space-padded reply, so a failed query gives 0.
-        MidiPosition = Val(returnedString$)
+        MidiPosition = Val(returnedString)
 
         Return MidiPosition
 
@@ -48,14 +48,14 @@ Module MyMidi
         Dim Hwnd As Integer
         Dim returnedString As String
         returnedString = Space(256)
-        Dim command1 As Integer
-        command1 = 512
+        Dim bufsize As Integer
+        bufsize = 512
         Hwnd = 0
         rc = mciSendString("Status Midi mode", _
-            returnedString, command1, Hwnd)
+            returnedString, bufsize, Hwnd)
         ' True only when the mode reply starts with P, as in "playing"; any other reply, or none,
         ' gives False.
-        Return (UCase(Left$(returnedString.ToString, 1)) = "P")
+        Return (UCase(Left$(returnedString, 1)) = "P")
 
     End Function
 
