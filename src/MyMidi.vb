@@ -76,9 +76,6 @@ Module MyMidi
 
     Public Sub Stopmidi()
 
-        Dim temp As String
-        Dim bufp As String
-        bufp = "                                                  "
         Dim bufsize As Integer
         bufsize = 1
         Dim rc As Integer
@@ -94,8 +91,6 @@ Module MyMidi
 
         'Midiを再生する。再生されているものがあれば停止する。
 
-        Dim fname As String
-        fname = "                                                  "
         Dim result As String
         result = Space(256)
         Dim rc As Integer
@@ -125,8 +120,6 @@ Module MyMidi
 
         'Midiを再生する。再生されているものがあれば停止する。
 
-        Dim fname As String
-        fname = ""
         Dim result As String
         result = Space(256)
         Dim rc As Integer

@@ -232,7 +232,7 @@ Module TsunToreCode
                 PointsText = PointsText & Points.ToString & "Points"
                 KaguraPoint = KaguraPoint + Points
             Case 4
-                PointsText = PointsText & (Points).ToString & "Points × 2"
+                PointsText = PointsText & Points.ToString & "Points × 2"
                 KaguraPoint = KaguraPoint + (Points * 2)
             Case 5
                 PointsText = PointsText & Points.ToString & "Points × 3"
