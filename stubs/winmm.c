@@ -5,15 +5,12 @@
 #include <strings.h>
 #include <time.h>
 
-#define SLOTS 8
+/* MyMidi opens one device at a time, under the alias it names in each command. */
+static struct { char alias[64]; int open, playing; struct timespec start; } device;
 
-static struct { char alias[64]; int open, playing; struct timespec start; } slot[SLOTS];
-
-static int find(const char *alias)
+static int is_open(const char *alias)
 {
-    for (int i = 0; i < SLOTS; i++)
-        if (slot[i].open && strcasecmp(slot[i].alias, alias) == 0) return i;
-    return -1;
+    return device.open && strcasecmp(device.alias, alias) == 0;
 }
 
 static void reply(char *buffer, int size, const char *text)
@@ -24,44 +21,41 @@ static void reply(char *buffer, int size, const char *text)
 int mciSendString(const char *command, char *buffer, int size, void *hwnd)
 {
     char verb[16], file[1024], alias[64], item[16], text[32];
-    int i;
     (void)hwnd;
     if (sscanf(command, "%15s", verb) != 1) return 1;
     if (strcasecmp(verb, "open") == 0) {
         if (sscanf(command, "%*s \"%1023[^\"]\" type sequencer alias %63s", file, alias) != 2) return 1;
-        if (find(alias) >= 0) return 2;
+        if (device.open) return 2;
         for (char *p = file; *p; p++) if (*p == '\\') *p = '/';
         FILE *f = fopen(file, "rb");
         if (!f) return 3;
         fclose(f);
-        for (i = 0; i < SLOTS && slot[i].open; i++) ;
-        if (i == SLOTS) return 4;
-        snprintf(slot[i].alias, sizeof slot[i].alias, "%s", alias);
-        slot[i].open = 1;
-        slot[i].playing = 0;
+        snprintf(device.alias, sizeof device.alias, "%s", alias);
+        device.open = 1;
+        device.playing = 0;
         return 0;
     }
-    if (sscanf(command, "%*s %63s", alias) != 1 || (i = find(alias)) < 0) return 5;
+    if (sscanf(command, "%*s %63s", alias) != 1 || !is_open(alias)) return 5;
     if (strcasecmp(verb, "play") == 0) {
-        slot[i].playing = 1;
-        clock_gettime(CLOCK_MONOTONIC, &slot[i].start);
+        device.playing = 1;
+        clock_gettime(CLOCK_MONOTONIC, &device.start);
         return 0;
     }
     if (strcasecmp(verb, "close") == 0) {
-        slot[i].open = 0;
+        device.open = 0;
         return 0;
     }
     if (strcasecmp(verb, "status") == 0 && sscanf(command, "%*s %*s %15s", item) == 1) {
         if (strcasecmp(item, "mode") == 0) {
-            reply(buffer, size, slot[i].playing ? "playing" : "stopped");
+            reply(buffer, size, device.playing ? "playing" : "stopped");
             return 0;
         }
         if (strcasecmp(item, "position") == 0) {
             struct timespec now;
             long ms = 0;
-            if (slot[i].playing) {
+            if (device.playing) {
                 clock_gettime(CLOCK_MONOTONIC, &now);
-                ms = (now.tv_sec - slot[i].start.tv_sec) * 1000 + (now.tv_nsec - slot[i].start.tv_nsec) / 1000000;
+                ms = (now.tv_sec - device.start.tv_sec) * 1000 + (now.tv_nsec - device.start.tv_nsec) / 1000000;
             }
             snprintf(text, sizeof text, "%ld", ms);
             reply(buffer, size, text);
